@@ -27,24 +27,26 @@ Public Class IPTextBoxControlTests
         End Using
     End Sub
 
-    Private Sub Press(ByVal ipBox As IPTextBoxControl.IPTextBoxControl, ByVal key As Keys)
+    Private Sub Send(ByVal ipBox As IPTextBoxControl.IPTextBoxControl, ByVal msg As Integer, ByVal wParam As Integer)
         Dim box = ipBox.ActiveControl
-        WndProc.Invoke(box, New Object() {Message.Create(box.Handle, WM_KEYDOWN, New IntPtr(key), IntPtr.Zero)})
+        WndProc.Invoke(box, New Object() {Message.Create(box.Handle, msg, New IntPtr(wParam), IntPtr.Zero)})
+    End Sub
+
+    Private Sub Press(ByVal ipBox As IPTextBoxControl.IPTextBoxControl, ByVal key As Keys)
+        Send(ipBox, WM_KEYDOWN, key)
     End Sub
 
     Private Sub Type(ByVal ipBox As IPTextBoxControl.IPTextBoxControl, ByVal text As String)
         For Each c As Char In text
-            Press(ipBox, CType(AscW(Char.ToUpper(c)), Keys))
-            Dim box = ipBox.ActiveControl
-            WndProc.Invoke(box, New Object() {Message.Create(box.Handle, WM_CHAR, New IntPtr(AscW(c)), IntPtr.Zero)})
+            Send(ipBox, WM_KEYDOWN, AscW(Char.ToUpper(c)))
+            Send(ipBox, WM_CHAR, AscW(c))
         Next
     End Sub
 
     <Fact>
     Public Sub TypingAnAddressFillsThePartsAndReadsZeroPadded()
         OnForm(Sub(ipBox)
-                   Type(ipBox, "19a2168")
-                   Type(ipBox, "1")
+                   Type(ipBox, "19a21681")
                    Press(ipBox, Keys.Right)
                    Type(ipBox, "10")
                    Assert.Equal("192", ipBox.Controls("txtIP1").Text)

@@ -29,8 +29,7 @@ Public Class IPTextBoxControl
         txtIP3.Text = ""
         txtIP4.Text = ""
 
-        ' TextChanged returns early on empty text without touching the stored parts, so they are
-        ' reset here as well as the boxes.
+        ' Emptying a box stores its part as "000"; the stored parts are reset here as well.
         mIPValue1 = "000"
         mIPValue2 = "000"
         mIPValue3 = "000"
@@ -57,14 +56,15 @@ Public Class IPTextBoxControl
                 IPArray(i) = "0"
             Next i
 
-            ' Split replaces the whole array. Anything but exactly four dot-separated parts leaves
-            ' the control unchanged.
+            ' Split replaces the whole array. Anything but exactly four dot-separated parts, none of
+            ' them empty, leaves the control unchanged.
             IPArray = Split(Value, ".")
 
             'IP値として適正か判定
             If UBound(IPArray) <> 3 Then Exit Property
 
             For i = 0 To 3
+                If IPArray(i) = "" Then Exit Property
                 IPArrayBuff(i) = IPArray(i)
             Next i
 
@@ -87,16 +87,16 @@ Public Class IPTextBoxControl
             ' refreshes its stored part, and CInt drops leading zeros, so "010" shows as "10".
             If IPArrayBuff(0).Length = 0 And IPArrayBuff(1).Length = 0 And IPArrayBuff(2).Length = 0 And IPArrayBuff(3).Length = 0 Then
                 ' Parts of 255 or more are written as 255, so "300" becomes 255.
-                If CInt(IPArray(0)) >= 255 Then
+                If Val(IPArray(0)) >= 255 Then
                     IPArray(0) = "255"
                 End If
-                If CInt(IPArray(1)) >= 255 Then
+                If Val(IPArray(1)) >= 255 Then
                     IPArray(1) = "255"
                 End If
-                If CInt(IPArray(2)) >= 255 Then
+                If Val(IPArray(2)) >= 255 Then
                     IPArray(2) = "255"
                 End If
-                If CInt(IPArray(3)) >= 255 Then
+                If Val(IPArray(3)) >= 255 Then
                     IPArray(3) = "255"
                 End If
 
@@ -151,12 +151,15 @@ Public Class IPTextBoxControl
     End Sub
 
     Private Sub txtIP1_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtIP1.TextChanged
-        If txtIP1.Text = "" Then Exit Sub
+        If txtIP1.Text = "" Then
+            mIPValue1 = "000"
+            Exit Sub
+        End If
 
-        ' bufValue holds the text from before the last key press, so a value over 255 reverts to
-        ' it: "25" then "6" gives "256" and goes back to "25". One buffer serves all four parts.
-        If CInt(txtIP1.Text) >= 256 Then
-            txtIP1.Text = bufValue
+        ' Text that is not all digits, which only a paste brings in, or a value over 255 reverts to
+        ' the part's stored value: "25" then "6" gives "256" and goes back to "25".
+        If txtIP1.Text Like "*[!0-9]*" OrElse CInt(txtIP1.Text) >= 256 Then
+            txtIP1.Text = CInt(mIPValue1)
         End If
         ' A third digit moves focus to the next part. The arguments keep to tab stops and never
         ' wrap past the last part.
@@ -192,10 +195,13 @@ Public Class IPTextBoxControl
     End Sub
 
     Private Sub txtIP2_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtIP2.TextChanged
-        If txtIP2.Text = "" Then Exit Sub
+        If txtIP2.Text = "" Then
+            mIPValue2 = "000"
+            Exit Sub
+        End If
 
-        If CInt(txtIP2.Text) >= 256 Then
-            txtIP2.Text = bufValue
+        If txtIP2.Text Like "*[!0-9]*" OrElse CInt(txtIP2.Text) >= 256 Then
+            txtIP2.Text = CInt(mIPValue2)
         End If
         If txtIP2.TextLength = 3 Then
             Me.SelectNextControl(Me.ActiveControl, True, True, False, False)
@@ -228,10 +234,13 @@ Public Class IPTextBoxControl
     End Sub
 
     Private Sub txtIP3_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtIP3.TextChanged
-        If txtIP3.Text = "" Then Exit Sub
+        If txtIP3.Text = "" Then
+            mIPValue3 = "000"
+            Exit Sub
+        End If
 
-        If CInt(txtIP3.Text) >= 256 Then
-            txtIP3.Text = bufValue
+        If txtIP3.Text Like "*[!0-9]*" OrElse CInt(txtIP3.Text) >= 256 Then
+            txtIP3.Text = CInt(mIPValue3)
         End If
         If txtIP3.TextLength = 3 Then
             Me.SelectNextControl(Me.ActiveControl, True, True, False, False)
@@ -264,10 +273,13 @@ Public Class IPTextBoxControl
     End Sub
 
     Private Sub txtIP4_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtIP4.TextChanged
-        If txtIP4.Text = "" Then Exit Sub
+        If txtIP4.Text = "" Then
+            mIPValue4 = "000"
+            Exit Sub
+        End If
 
-        If CInt(txtIP4.Text) >= 256 Then
-            txtIP4.Text = bufValue
+        If txtIP4.Text Like "*[!0-9]*" OrElse CInt(txtIP4.Text) >= 256 Then
+            txtIP4.Text = CInt(mIPValue4)
         End If
         mIPValue4 = Microsoft.VisualBasic.Right("00" & txtIP4.Text, 3)
     End Sub

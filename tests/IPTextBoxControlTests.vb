@@ -60,6 +60,16 @@ Public Class IPTextBoxControlTests
                    Type(ipBox, "256")
                    Assert.Equal("25", ipBox.Controls("txtIP1").Text)
                    Assert.Equal("025.000.000.000", ipBox.IPValue)
+                   ' A paste skips the key filter and the key-press buffer: the part keeps its own text.
+                   ipBox.Controls("txtIP2").Focus()
+                   Type(ipBox, "7")
+                   For Each pasted In {"300", "x"}
+                       Dim part = CType(ipBox.Controls("txtIP2"), TextBox)
+                       part.SelectAll()
+                       part.Paste(pasted)
+                       Assert.Equal("7", part.Text)
+                   Next
+                   Assert.Equal("025.007.000.000", ipBox.IPValue)
                End Sub)
     End Sub
 
@@ -74,6 +84,8 @@ Public Class IPTextBoxControlTests
                    Type(ipBox, ChrW(Keys.Back))
                    Assert.Equal("txtIP2", ipBox.ActiveControl.Name)
                    Assert.Equal("4", ipBox.ActiveControl.Text)
+                   Type(ipBox, ChrW(Keys.Back))
+                   Assert.Equal("001.000.000.000", ipBox.IPValue)
                    Press(ipBox, Keys.Left)
                    Press(ipBox, Keys.Left)
                    Assert.Equal("txtIP1", ipBox.ActiveControl.Name)
@@ -86,10 +98,12 @@ Public Class IPTextBoxControlTests
                    ipBox.IPValue = "10.300.0.7"
                    Assert.Equal("255", ipBox.Controls("txtIP2").Text)
                    Assert.Equal("010.255.000.007", ipBox.IPValue)
-                   For Each bad In {"1.2.3", "1.2.3.4.5", "1.2.x.4", ""}
+                   For Each bad In {"1.2.3", "1.2.3.4.5", "1.2.x.4", "1..3.4", ""}
                        ipBox.IPValue = bad
                        Assert.Equal("010.255.000.007", ipBox.IPValue)
                    Next
+                   ipBox.IPValue = "1.2.3.99999999999"
+                   Assert.Equal("001.002.003.255", ipBox.IPValue)
                End Sub)
     End Sub
 

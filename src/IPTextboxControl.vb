@@ -18,8 +18,6 @@ Public Class IPTextBoxControl
     Dim mLicenseCode As String          'License文字列
     Dim LicenseScreenTime As Integer = 0 'メッセージボックスの表示フラグ
 
-    Dim bufValue As String              'Byte判定ルーチン用バッファ
-
     'Call            : 引数無し
     'Return          : 成功 0
     'Function        : テキストを空にする
@@ -135,7 +133,6 @@ Public Class IPTextBoxControl
 
     Private Sub txtIP1_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtIP1.KeyPress
         'LicenseCode校正(1)
-        bufValue = txtIP1.Text
         ' Digit filtering runs before the license check, so the early exit below never lets other
         ' characters through.
         If (e.KeyChar < "0"c Or e.KeyChar > "9"c) And Not e.KeyChar = vbBack Then
@@ -179,7 +176,6 @@ Public Class IPTextBoxControl
     End Sub
 
     Private Sub txtIP2_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtIP2.KeyPress
-        bufValue = txtIP2.Text
         If (e.KeyChar < "0"c Or e.KeyChar > "9"c) And Not e.KeyChar = vbBack Then
             e.Handled = True
         End If
@@ -218,7 +214,6 @@ Public Class IPTextBoxControl
     End Sub
 
     Private Sub txtIP3_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtIP3.KeyPress
-        bufValue = txtIP3.Text
         If (e.KeyChar < "0"c Or e.KeyChar > "9"c) And Not e.KeyChar = vbBack Then
             e.Handled = True
         End If
@@ -257,7 +252,6 @@ Public Class IPTextBoxControl
     End Sub
 
     Private Sub txtIP4_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtIP4.KeyPress
-        bufValue = txtIP4.Text
         If (e.KeyChar < "0"c Or e.KeyChar > "9"c) And Not e.KeyChar = vbBack Then
             e.Handled = True
         End If

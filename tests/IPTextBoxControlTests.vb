@@ -60,7 +60,7 @@ Public Class IPTextBoxControlTests
                    Type(ipBox, "256")
                    Assert.Equal("25", ipBox.Controls("txtIP1").Text)
                    Assert.Equal("025.000.000.000", ipBox.IPValue)
-                   ' A paste skips the key filter and the key-press buffer: the part keeps its own text.
+                   ' A paste skips the key filter: the part keeps its own text.
                    ipBox.Controls("txtIP2").Focus()
                    Type(ipBox, "7")
                    For Each pasted In {"300", "x"}
